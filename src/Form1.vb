@@ -108,8 +108,10 @@ Public Class Form1
 
         Dim BrwsNd As String = "" ' < -------------------------------------------カテゴリー指定用
 
-        ' ItemPage is always sent, empty. BrowseNode is sent only when it is non-empty.
-        request("ItemPage") = ItmPg
+        ' ItemPage and BrowseNode are sent only when they are non-empty.
+        If (ItmPg.Length > 0) Then
+            request("ItemPage") = ItmPg
+        End If
 
         Text = PGName & " - Amazonからの応答を待っています。"
 
@@ -482,7 +484,12 @@ Public Class Form1
 
             cdp = "http://www.amazon.co.jp/dp/" & asin.Text & ""
 
-            System.Diagnostics.Process.Start(cdp)
+            ' Mono's shell execute opens no URL, so on Unix the URL is handed to xdg-open.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", cdp)
+            Else
+                System.Diagnostics.Process.Start(cdp)
+            End If
         End If
     End Sub
 
