@@ -72,9 +72,8 @@ Public Class Form1
         End If
 
 
-        ' Char.IsNumber receives the text converted to a Char, which is its first character, so
-        ' only that character is tested.
-        If id.SelectedIndex = 0 And Char.IsNumber(EAN.Text) = False Then
+        ' Every character of a barcode must be a half-width digit.
+        If id.SelectedIndex = 0 And EAN.Text Like "*[!0-9]*" Then
             MsgBox("バーコードは半角数字で入力してください。")
             EAN.Focus()
             EAN.SelectAll()
@@ -149,6 +148,8 @@ Public Class Form1
         rls_ria = ""
         rls_dsc = ""
         aimg = ""
+        aimgw = 0
+        aimgh = 0
         ' TypeCode picks the response root: ItemLookupResponse for barcodes and ItemSearchResponse
         ' for keywords. Only the first Error message is shown.
         Dim errors As XmlNodeList = doc.SelectNodes("/aws:Item" & TypeCode & "Response/aws:Items/aws:Request/aws:Errors/aws:Error", ns)
@@ -287,14 +288,13 @@ Public Class Form1
         ' tmp.jpg.
         If KK.CheckState = CheckState.Checked Then
             If MsgBox("この情報で登録しますか？", vbYesNo, "CSV登録確認") = MsgBoxResult.Yes Then
-                DataSave(True, title.Text, art.Text, lab.Text, osl.Text, asin.Text, acdtz, aimg, aimgw, aimgh, rtime.Text, cunt.Text, hean.Text, SLs.Text)
+                Return DataSave(True, title.Text, art.Text, lab.Text, osl.Text, asin.Text, acdtz, aimg, aimgw, aimgh, rtime.Text, cunt.Text, hean.Text, SLs.Text)
             Else
-                DataSave(False)
+                Return DataSave(False)
             End If
         Else
-            DataSave(True, title.Text, art.Text, lab.Text, osl.Text, asin.Text, acdtz, aimg, aimgw, aimgh, rtime.Text, cunt.Text, hean.Text, SLs.Text)
+            Return DataSave(True, title.Text, art.Text, lab.Text, osl.Text, asin.Text, acdtz, aimg, aimgw, aimgh, rtime.Text, cunt.Text, hean.Text, SLs.Text)
         End If
-        Return Nothing
     End Function
 
 
@@ -425,15 +425,14 @@ Public Class Form1
 
         objW = CreateObject("Shell.Application")
         objWS = objW.BrowseForFolder(0, "フォルダを選んでください", &H11, "")
+        ' A cancelled dialog leaves the folder box as it was.
         If Not objWS Is Nothing Then
-            ' If the dialog is cancelled, ipath keeps its previous value, which is copied back
-            ' into DLD.
             ipath = objWS.Items.Item.Path
+            DLD.Text = ipath
         End If
 
         objW = Nothing
         objWS = Nothing
-        DLD.Text = ipath
     End Sub
 
 
@@ -679,7 +678,7 @@ Public Class Form1
 
             Dim BKS As Byte
             ' The barcode-list option is switched off for the run so the barcodes being read are
-            ' not appended to バーコードリスト.txt again. It is restored after the loop completes.
+            ' not appended to バーコードリスト.txt again. It is restored when the run ends or is stopped.
             BKS = CByte(blst.CheckState)
             blst.CheckState = CheckState.Unchecked
 
@@ -696,15 +695,14 @@ Public Class Form1
             Do While sr.Peek() >= 0
                 EAN.Text = sr.ReadLine()
                 Text = PGName & " - 一括処理中 " & EAN.Text
-                main()
-                ' Counts every line read, including lines whose lookup showed an error and
-                ' returned early.
-                nyr += 1
+                ' Counts only the CDs that were saved: main returns DataSave's result.
+                If main() Then nyr += 1
                 ' bc is checked only between barcodes, so a stop takes effect after the current
                 ' lookup and save have finished.
                 If bc = 1 Then
                     MsgBox("処理を中止しました。")
                     bc = 0
+                    blst.CheckState = CType(BKS, System.Windows.Forms.CheckState)
                     id.Enabled = True
                     EAN.Enabled = True
                     Text = PGName
