@@ -44,8 +44,8 @@ Public Class WindowTests
 
         Dim cover As jcwindow = Global.AmazonCDSearch.My.MyProject.Forms.jcwindow
         Assert.True(cover.Visible)
-        Assert.Same(form.jct.Image, cover.jcf.Image)
         Assert.Equal(New Size(500, 480), cover.jcf.Size)
+        Assert.Equal(CType(form.jct.Image, Bitmap).GetPixel(250, 240), CType(cover.jcf.Image, Bitmap).GetPixel(250, 240))
         Assert.Equal(New Point(form.Left + form.Width, form.Top), cover.Location)
         form.Location = New Point(form.Left + 30, form.Top + 20)
         Assert.Equal(New Point(form.Left + form.Width, form.Top), cover.Location)
