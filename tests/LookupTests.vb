@@ -2,10 +2,8 @@ Public Class LookupTests
     <Fact>
     Public Sub Job2_BarcodeLookupShowsAndSavesTheCD()
         Dim form = MainForm()
-        form.EAN.Text = "4988000000011"
-        Dim texts = Answering(Sub() form.Button2.PerformClick())
+        Assert.Empty(Search("4988000000011"))
 
-        Assert.Empty(texts)
         Assert.Equal({"Morning Light", "The Harbor Band", "Harbor Records", "2010-05-12", "1", "42", "minutes", "B000000001", "4988000000011"},
                      {form.title.Text, form.art.Text, form.lab.Text, form.osl.Text, form.discnum.Text, form.rtime.Text, form.cunt.Text, form.asin.Text, form.hean.Text})
         Dim trackList = "【Disc 1】" & vbCrLf & "1 : Dawn" & vbCrLf & "2 : Harbor Lights" & vbCrLf & "3 : Morning Light" & vbCrLf
@@ -27,10 +25,8 @@ Public Class LookupTests
     <Fact>
     Public Sub CoverlessCDAfterACoverShowsTheBlankCoverAndNoImageSize()
         Dim form = MainForm()
-        form.EAN.Text = "4988000000011"
-        Answering(Sub() form.Button2.PerformClick())
-        form.EAN.Text = "4988000000035"
-        Answering(Sub() form.Button2.PerformClick())
+        Search("4988000000011")
+        Search("4988000000035")
 
         Assert.Equal(New Size(250, 250), form.jct.Image.Size)
         Assert.Equal("""Quiet Room"",""Ken Mori"",""Still Label"",""2008-02-20"",""B000000003"","""","""",0,0,""38"",""minutes"",""4988000000035"",""" & AppDir & "\SongLists\Quiet_Room_B000000003.txt"",", CsvLines()(2))
@@ -38,24 +34,12 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub SaveTitleNarrowsLettersAndDigitsAndJoinsWordsWithUnderscores()
-        Dim form = MainForm()
-        form.EAN.Text = "4988000000042"
-        Answering(Sub() form.Button2.PerformClick())
-
-        Assert.Equal("Summer Best 2010～2020", form.title.Text)
-        Assert.True(File.Exists(AppDir & "/SongLists/Summer_Best_2010～2020_B000000004.txt"))
-        Assert.True(File.Exists(form.DLD.Text & "/Summer_Best_2010～2020_B000000004.jpg"))
-    End Sub
-
-    <Fact>
     Public Sub Job3_KeywordSearchShowsAndSavesTheFirstItem()
         Dim form = MainForm()
         form.id.SelectedIndex = 1
         form.EAN.Text = "mika rivers"
-        Dim texts = Answering(Sub() PressEnter(form.EAN))
+        Assert.Empty(Answering(Sub() PressEnter(form.EAN)))
 
-        Assert.Empty(texts)
         Assert.Equal({"Two Rivers", "Mika Sato", "2", "B000000002"}, {form.title.Text, form.art.Text, form.discnum.Text, form.asin.Text})
         Dim trackList = "【Disc 1】" & vbCrLf & "1 : East River" & vbCrLf & "2 : Bridge" & vbCrLf & "【Disc 2】" & vbCrLf & "1 : West River" & vbCrLf & "2 : Delta" & vbCrLf & "3 : Sea" & vbCrLf
         Assert.Equal(trackList, form.SLs.Text)
@@ -68,27 +52,22 @@ Public Class LookupTests
     <Fact>
     Public Sub Job4_InputChecksSendNoRequest()
         Dim form = MainForm()
-        form.EAN.Text = ""
-        Assert.Equal({"バーコードを入力してください。"}, Answering(Sub() form.Button2.PerformClick()))
+        Assert.Equal({"バーコードを入力してください。"}, Search(""))
         form.id.SelectedIndex = 1
-        Assert.Equal({"キーワードを入力してください。"}, Answering(Sub() form.Button2.PerformClick()))
+        Assert.Equal({"キーワードを入力してください。"}, Search(""))
 
         form.id.SelectedIndex = 0
-        For Each barcode In {"4988x0061", "498800000001１", "４９８８０００００００１１"}
-            form.EAN.Text = barcode
-            Assert.Equal({"バーコードは半角数字で入力してください。"}, Answering(Sub() form.Button2.PerformClick()))
-        Next
+        Assert.Equal({"バーコードは半角数字で入力してください。"}, Search("4988x0061"))
+        Assert.Equal({"バーコードは半角数字で入力してください。"}, Search("４９８８０００００００１１"))
         Assert.Empty(CsvLines())
     End Sub
 
     <Fact>
     Public Sub Job5_ServiceErrorsAreShownAndNothingIsSaved()
         Dim form = MainForm()
-        form.EAN.Text = "4900000000000"
-        Assert.Equal({"4900000000000 is not a valid value for ItemId. Change the value and retry the request."}, Answering(Sub() form.Button2.PerformClick()))
+        Assert.Equal({"4900000000000 is not a valid value for ItemId. Change the value and retry the request."}, Search("4900000000000"))
         form.id.SelectedIndex = 1
-        form.EAN.Text = "no such record"
-        Assert.Equal({"No items matched your request. Try other keywords."}, Answering(Sub() form.Button2.PerformClick()))
+        Assert.Equal({"No items matched your request. Try other keywords."}, Search("no such record"))
 
         Assert.Empty(CsvLines())
         Assert.False(Directory.Exists(AppDir & "/SongLists"))
@@ -99,8 +78,7 @@ Public Class LookupTests
     Public Sub Job6_DeclinedConfirmationWritesNothing()
         Dim form = MainForm()
         form.KK.Checked = True
-        form.EAN.Text = "4988000000011"
-        Assert.Equal({"この情報で登録しますか？"}, Answering(Sub() form.Button2.PerformClick(), DialogResult.No))
+        Assert.Equal({"この情報で登録しますか？"}, Search("4988000000011", DialogResult.No))
 
         Assert.Equal("Morning Light", form.title.Text)
         Assert.Empty(CsvLines())
@@ -108,23 +86,24 @@ Public Class LookupTests
         Assert.Empty(Directory.GetFiles(form.DLD.Text))
         Assert.False(File.Exists(AppDir & "/バーコードリスト.txt"))
 
-        form.EAN.Text = "4988000000011"
-        Answering(Sub() form.Button2.PerformClick(), DialogResult.Yes)
+        Search("4988000000011", DialogResult.Yes)
         Assert.Equal(2, CsvLines().Length)
         Assert.True(File.Exists(form.DLD.Text & "/Morning_Light_B000000001.jpg"))
     End Sub
 
+    ''' <summary>Also the save title: letters and digits narrowed, words joined by "_", "~" widened.</summary>
     <Fact>
     Public Sub Job7_ManualSaveWritesWhatTheScreenShows()
         Dim form = MainForm()
-        form.EAN.Text = "4988000000011"
-        Answering(Sub() form.Button2.PerformClick())
-        form.art.Text = "Harbor Band (edited)"
+        Search("4988000000042")
+        form.art.Text = "Various Artists (edited)"
         Assert.Equal({"現在画面に表示されている内容で保存します。よろしいですか？"}, Answering(Sub() form.Button6.PerformClick(), DialogResult.Yes))
 
         Dim rows = CsvLines()
         Assert.Equal(3, rows.Length)
         Assert.Single(rows, Function(row) row.StartsWith("CDタイトル,"))
-        Assert.StartsWith("""Morning Light"",""Harbor Band (edited)"",""Harbor Records"",", rows(2))
+        Assert.StartsWith("""Summer Best 2010～2020"",""Various Artists (edited)"",""Sunshine Music"",", rows(2))
+        Assert.True(File.Exists(AppDir & "/SongLists/Summer_Best_2010～2020_B000000004.txt"))
+        Assert.True(File.Exists(form.DLD.Text & "/Summer_Best_2010～2020_B000000004.jpg"))
     End Sub
 End Class

@@ -54,6 +54,13 @@ Friend Module Ui
         GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {e})
     End Sub
 
+    ''' <summary>Types text into the input box and clicks 検索, answering its dialogs as Answering does.</summary>
+    Friend Function Search(text As String, ParamArray answers() As Object) As List(Of String)
+        Dim form As Form1 = Global.AmazonCDSearch.My.MyProject.Forms.Form1
+        form.EAN.Text = text
+        Return Answering(Sub() form.Button2.PerformClick(), answers)
+    End Function
+
     Friend Sub PressEnter(box As TextBox)
         Raise(box, "OnKeyPress", New KeyPressEventArgs(ControlChars.Cr))
     End Sub

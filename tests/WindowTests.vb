@@ -38,8 +38,7 @@ Public Class WindowTests
     <Fact>
     Public Sub Job12_CoverWindowShowsTheCoverBesideTheFormAndClosesOnClick()
         Dim form = MainForm()
-        form.EAN.Text = "4988000000011"
-        Answering(Sub() form.Button2.PerformClick())
+        Search("4988000000011")
         Raise(form.jct, "OnClick", EventArgs.Empty)
 
         Dim cover As jcwindow = Global.AmazonCDSearch.My.MyProject.Forms.jcwindow
@@ -62,8 +61,7 @@ Public Class WindowTests
         Assert.False(form.SLs.Visible)
         Assert.Equal(height - form.SLs.Height, form.Height)
 
-        form.EAN.Text = "4988000000011"
-        Answering(Sub() form.Button2.PerformClick())
+        Search("4988000000011")
         Assert.EndsWith(",""4988000000011"","""",", CsvLines()(1))
         Assert.False(Directory.Exists(AppDir & "/SongLists") AndAlso Directory.GetFiles(AppDir & "/SongLists").Any())
 
