@@ -83,14 +83,13 @@ class Handler(BaseHTTPRequestHandler):
         self.wfile.write(body)
 
     def api(self, host, query):
-        pairs = urllib.parse.parse_qsl(query, keep_blank_values=True)
-        params = dict(pairs)
+        params = dict(urllib.parse.parse_qsl(query, keep_blank_values=True))
         operation = params.get("Operation", "")
         signature = params.pop("Signature", "")
-        signed = "&".join(encode(k) + "=" + encode(v) for k, v in sorted(params.items(), key=lambda p: p[0].encode()))
-        digest = hmac.new(self.secret.encode(), f"GET\n{host}\n/onca/xml\n{signed}".encode(), hashlib.sha256).digest()
         if params.get("AWSAccessKeyId") != self.key_id:
             return self.refuse(operation, "InvalidClientTokenId", "The AWS Access Key Id you provided does not exist in our records.")
+        signed = "&".join(encode(k) + "=" + encode(v) for k, v in sorted(params.items(), key=lambda p: p[0].encode()))
+        digest = hmac.new(self.secret.encode(), f"GET\n{host}\n/onca/xml\n{signed}".encode(), hashlib.sha256).digest()
         if not hmac.compare_digest(base64.b64encode(digest).decode(), signature):
             return self.refuse(operation, "SignatureDoesNotMatch", "The request signature we calculated does not match the signature you provided.")
 
