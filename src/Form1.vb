@@ -257,10 +257,10 @@ Public Class Form1
             ' Every lookup downloads to the same tmp.jpg beside the program, replacing the
             ' previous cover.
             WC.DownloadFile(aimg, My.Application.Info.DirectoryPath & "\tmp.jpg")
-            ' The stream stays open while jct shows the image, as Image.FromStream requires.
-            ' DataSave later closes it or replaces it with the saved copy.
-            JImg = New FileStream(My.Application.Info.DirectoryPath & "\tmp.jpg", FileMode.Open)
-            jct.Image = Image.FromStream(JImg)
+            ' Opened for reading only, so that DataSave can copy the file while it is open. jct
+            ' shows a copy of the image, which stays drawable after DataSave closes the stream.
+            JImg = New FileStream(My.Application.Info.DirectoryPath & "\tmp.jpg", FileMode.Open, FileAccess.Read)
+            jct.Image = New Bitmap(Image.FromStream(JImg))
 
 
             ' EF is the longer side, so 500x480 gives 500. Above the box height the picture is
@@ -370,11 +370,13 @@ Public Class Form1
                     MkDir(ipath)
                 End If
                 ' tmp.jpg is copied over any existing file, then the preview is reloaded from the
-                ' saved copy so the temporary file's stream can be closed.
+                ' saved copy so the temporary file's stream can be closed. A declined confirmation
+                ' deleted tmp.jpg, so a manual save after it downloads the cover again.
+                If Not File.Exists(My.Application.Info.DirectoryPath & "\tmp.jpg") Then My.Computer.Network.DownloadFile(aimg, My.Application.Info.DirectoryPath & "\tmp.jpg")
                 File.Copy(My.Application.Info.DirectoryPath & "\tmp.jpg", dldir, True)
                 JImg.close()
                 JImg = New FileStream(dldir, FileMode.Open)
-                jct.Image = Image.FromStream(JImg)
+                jct.Image = New Bitmap(Image.FromStream(JImg))
             End If
             If blst.CheckState = CheckState.Checked Then
                 Text = PGName & " - バーコードリスト処理中"

@@ -105,5 +105,11 @@ Public Class LookupTests
         Assert.StartsWith("""Summer Best 2010～2020"",""Various Artists (edited)"",""Sunshine Music"",", rows(2))
         Assert.True(File.Exists(AppDir & "/SongLists/Summer_Best_2010～2020_B000000004.txt"))
         Assert.True(File.Exists(form.DLD.Text & "/Summer_Best_2010～2020_B000000004.jpg"))
+
+        ' After a declined confirmation, which deletes tmp.jpg, the cover is saved too.
+        form.KK.Checked = True
+        Search("4988000000011", DialogResult.No)
+        Answering(Sub() form.Button6.PerformClick(), DialogResult.Yes)
+        Assert.True(File.Exists(form.DLD.Text & "/Morning_Light_B000000001.jpg"))
     End Sub
 End Class
