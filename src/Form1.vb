@@ -702,6 +702,7 @@ Public Class Form1
                 ' bc is checked only between barcodes, so a stop takes effect after the current
                 ' lookup and save have finished.
                 If bc = 1 Then
+                    sr.Close()
                     MsgBox("処理を中止しました。")
                     bc = 0
                     blst.CheckState = CType(BKS, System.Windows.Forms.CheckState)
@@ -711,6 +712,7 @@ Public Class Form1
                     Return
                 End If
             Loop
+            sr.Close()
             Text = PGName
             id.Enabled = True
             EAN.Enabled = True
