@@ -8,9 +8,8 @@ Public Class jcwindow
     End Sub
 
     Private Sub jcwindow_Load(sender As Object, e As EventArgs) Handles Me.Load
-        ' Shows a copy of Form1.jct's current image instead of the designer default: Mono's libgdiplus
-        ' leaves a 24-bit image (a JPEG cover) blank in this box, and draws the copy.
-        jcf.Image = New Bitmap(Form1.jct.Image)
+        ' Shows Form1.jct's current image instead of the designer default.
+        jcf.Image = Form1.jct.Image
         ' Flush against Form1's right edge, tops aligned: Form1 at X=100, width 400 gives X=500.
         Me.Location = New Point(Form1.Location.X + Form1.Width, Form1.Location.Y)
         Me.Icon = My.Resources.CDJ
