@@ -6,7 +6,7 @@ Public Class BatchTests
     End Function
 
     <Fact>
-    Public Sub Job8_BatchLooksUpEachBarcodeAndCountsTheCDsSaved()
+    Public Sub BatchLooksUpEachBarcodeAndCountsTheCDsSaved()
         Dim form = MainForm()
         Dim list = BarcodeFile("4988000000011", "4900000000000", "4988000000028")
         Dim texts = Answering(Sub() form.Button4.PerformClick(), list)
@@ -21,7 +21,7 @@ Public Class BatchTests
     End Sub
 
     <Fact>
-    Public Sub Job8_StopEndsTheBatchAfterTheCurrentBarcode()
+    Public Sub StopEndsTheBatchAfterTheCurrentBarcode()
         Dim form = MainForm()
         Dim list = BarcodeFile("4900000000000", "4988000000011", "4988000000028")
         Dim stopAndClose As Func(Of DialogResult) = Function()

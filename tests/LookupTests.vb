@@ -1,6 +1,6 @@
 Public Class LookupTests
     <Fact>
-    Public Sub Job2_BarcodeLookupShowsAndSavesTheCD()
+    Public Sub BarcodeLookupShowsAndSavesTheCD()
         Dim form = MainForm()
         Assert.Empty(Search("4988000000011"))
 
@@ -34,7 +34,7 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub Job3_KeywordSearchShowsAndSavesTheFirstItem()
+    Public Sub KeywordSearchShowsAndSavesTheFirstItem()
         Dim form = MainForm()
         form.id.SelectedIndex = 1
         form.EAN.Text = "mika rivers"
@@ -50,7 +50,7 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub Job4_InputChecksSendNoRequest()
+    Public Sub InputChecksSendNoRequest()
         Dim form = MainForm()
         Assert.Equal({"バーコードを入力してください。"}, Search(""))
         form.id.SelectedIndex = 1
@@ -63,7 +63,7 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub Job5_ServiceErrorsAreShownAndNothingIsSaved()
+    Public Sub ServiceErrorsAreShownAndNothingIsSaved()
         Dim form = MainForm()
         Assert.Equal({"4900000000000 is not a valid value for ItemId. Change the value and retry the request."}, Search("4900000000000"))
         form.id.SelectedIndex = 1
@@ -75,7 +75,7 @@ Public Class LookupTests
     End Sub
 
     <Fact>
-    Public Sub Job6_DeclinedConfirmationWritesNothing()
+    Public Sub DeclinedConfirmationWritesNothing()
         Dim form = MainForm()
         form.KK.Checked = True
         Assert.Equal({"この情報で登録しますか？"}, Search("4988000000011", DialogResult.No))
@@ -93,7 +93,7 @@ Public Class LookupTests
 
     ''' <summary>Also the save title: letters and digits narrowed, words joined by "_", "~" widened.</summary>
     <Fact>
-    Public Sub Job7_ManualSaveWritesWhatTheScreenShows()
+    Public Sub ManualSaveWritesWhatTheScreenShows()
         Dim form = MainForm()
         Search("4988000000042")
         form.art.Text = "Various Artists (edited)"

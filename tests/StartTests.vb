@@ -38,7 +38,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub Job1_SettingsReadAtStartAreWrittenBackOnClose()
+    Public Sub SettingsReadAtStartAreWrittenBackOnClose()
         Dim form = MainForm()
         Dim conf = Path.Combine(AppDir, "acdrd.conf")
         ' Read back as written: folder, search mode, nosl, blst, KK. Str writes each number with a leading space.

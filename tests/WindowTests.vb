@@ -1,6 +1,6 @@
 Public Class WindowTests
     <Fact>
-    Public Sub Job9_FolderBrowserFillsTheFolderBoxAndCancelKeepsIt()
+    Public Sub FolderBrowserFillsTheFolderBoxAndCancelKeepsIt()
         Dim form = MainForm()
         Dim restored = form.DLD.Text
         Answering(Sub() form.Button1.PerformClick(), DialogResult.Cancel)
@@ -12,7 +12,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub Job10_OpenAsksTheBrowserForTheCDPage()
+    Public Sub OpenAsksTheBrowserForTheCDPage()
         Dim form = MainForm()
         Dim log = Environment.GetEnvironmentVariable("XDG_OPEN_LOG")
         File.Delete(log)
@@ -30,13 +30,13 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub Job11_PrintWithNoPrinterShowsThePrintError()
+    Public Sub PrintWithNoPrinterShowsThePrintError()
         Dim form = MainForm()
         Assert.Equal({"プリントエラーが発生しました。"}, Answering(Sub() form.prt.PerformClick()))
     End Sub
 
     <Fact>
-    Public Sub Job12_CoverWindowShowsTheCoverBesideTheFormAndClosesOnClick()
+    Public Sub CoverWindowShowsTheCoverBesideTheFormAndClosesOnClick()
         Dim form = MainForm()
         Search("4988000000011")
         Raise(form.jct, "OnClick", EventArgs.Empty)
@@ -54,7 +54,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub Job13_NoTrackListHidesTheListAndWritesNone()
+    Public Sub NoTrackListHidesTheListAndWritesNone()
         Dim form = MainForm()
         Dim height = form.Height
         form.nosl.Checked = True
@@ -71,7 +71,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub Job14_SearchModeSetsTheImeAndFocusesTheInputBox()
+    Public Sub SearchModeSetsTheImeAndFocusesTheInputBox()
         Dim form = MainForm()
         form.id.SelectedIndex = 1
         Assert.Equal(ImeMode.NoControl, form.EAN.ImeMode)
