@@ -47,8 +47,6 @@ Public Class Form1
 
         Dim ENDPOINT As String = "webservices.amazon.co.jp"
 
-        Dim ReqName As String = ""
-
         Dim doc As New XmlDocument()
 
         Dim ns As New XmlNamespaceManager(doc.NameTable)
@@ -63,7 +61,6 @@ Public Class Form1
         Dim rls_ria As String = ""
         Dim rls_dsc As String = ""
 
-        Dim rQ As Integer = 0
         Dim WC As New System.Net.WebClient()
 
         If EAN.Text = "" Then
@@ -681,7 +678,7 @@ Public Class Form1
             Dim BKS As Byte
             ' The barcode-list option is switched off for the run so the barcodes being read are
             ' not appended to バーコードリスト.txt again. It is restored when the run ends or is stopped.
-            BKS = CByte(blst.CheckState)
+            BKS = blst.CheckState
             blst.CheckState = CheckState.Unchecked
 
             '選択されたファイルの絶対パスを取得
@@ -705,7 +702,7 @@ Public Class Form1
                     sr.Close()
                     MsgBox("処理を中止しました。")
                     bc = 0
-                    blst.CheckState = CType(BKS, System.Windows.Forms.CheckState)
+                    blst.CheckState = BKS
                     id.Enabled = True
                     EAN.Enabled = True
                     Text = PGName
@@ -718,7 +715,7 @@ Public Class Form1
             EAN.Enabled = True
             Button5.Enabled = False
             MsgBox("" & nyr & "件のCD情報を取得しました。")
-            blst.CheckState = CType(BKS, System.Windows.Forms.CheckState)
+            blst.CheckState = BKS
         End If
 
     End Sub
